@@ -311,6 +311,7 @@ Partial Public Class Form1
             l = 0
             Dim blOverDataDay As Boolean = False
             displaydata_DayX.Clear()
+            displaydata_DayXsmpl.Clear()
             ' Always produce exactly displayNmbr rows in the form {label, four prices, integer},
             ' so the drawing code can index every slot. For a period type not listed below, the
             ' rows keep an empty label and zeros.

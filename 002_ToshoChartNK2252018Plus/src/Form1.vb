@@ -44,7 +44,7 @@ Partial Public Class Form1
     Public kitenDate As DateTime
 
     Private DataDay1_YearCount As Integer
-    Private DataDay1_EachYearIndex() As Integer
+    Private DataDay1_EachYearIndex(199) As Integer
 
     Private DataDay2_d(,) As DateTime
     Private DataDay2_v(,) As Single
@@ -118,8 +118,8 @@ Partial Public Class Form1
     ''' Items are typed Object, so every read needs a cast, and a wrong element type fails only at
     ''' run time, not at compile time. The same holds for the other List(Of Object) fields below.
     ''' </summary>
-    Public displaydata_DayX As System.Collections.Generic.List(Of Object)
-    Public displaydata_DayXsmpl As System.Collections.Generic.List(Of Object)
+    Public displaydata_DayX As New System.Collections.Generic.List(Of Object)
+    Public displaydata_DayXsmpl As New System.Collections.Generic.List(Of Object)
     Public dispInitIndex As Integer
     Public dispFinalIndex As Integer
 
@@ -141,21 +141,21 @@ Partial Public Class Form1
     Private coef_s_A As Double
     Private coef_s_B As Double
 
-    Private Average As clsAverage
+    Private Average As New clsAverage
 
-    Private AverageDisp As System.Collections.Generic.List(Of Object)
-    Private AverageDispBM As System.Collections.Generic.List(Of Object)
-    Private AverageDisp_kind As Integer
+    Private AverageDisp As New System.Collections.Generic.List(Of Object)
+    Private AverageDispBM As New System.Collections.Generic.List(Of Object)
+    Private AverageDisp_kind As Integer = 1
 
-    Private Average_Set As System.Collections.Generic.List(Of Object)
+    Private Average_Set As New System.Collections.Generic.List(Of Object)
     Private AverageDispSetMode As Integer
 
     ''' <summary>
-    ''' The Color, Label and TextBox arrays are Nothing until created, and indexing them before then
-    ''' throws NullReferenceException. The form declares ten average labels and text boxes numbered
+    ''' The Label and TextBox arrays are Nothing until Form1_Load creates them, and indexing them
+    ''' before then throws NullReferenceException. The form declares ten average labels and text boxes numbered
     ''' 1 to 10, while array indexes start at 0.
     ''' </summary>
-    Private AverageSetColorArry As Color()
+    Private AverageSetColorArry(9) As Color
 
     Private Average_Label As Label()
     Private Average_TextBox As TextBox()
@@ -167,7 +167,7 @@ Partial Public Class Form1
     Private Average_LabelColorChangedFlag As Boolean
 
 #Region "線描画用定義"
-    Private PTLN As clsPointLineDraw
+    Private PTLN As New clsPointLineDraw
 #End Region
 
 #Region "txt_Memo_関連定義"
@@ -186,7 +186,7 @@ Partial Public Class Form1
     ''' ArrayList also holds its items as Object, so each read needs a cast, and a wrong item type
     ''' surfaces only at run time.
     ''' </summary>
-    Private MemoGazou_ArrayList As System.Collections.ArrayList
+    Private MemoGazou_ArrayList As New System.Collections.ArrayList
 
     Public MemoGazouSelectedNo As Integer
 

@@ -2448,7 +2448,7 @@ Public Class clsPointLineDraw
                     ' Mode 5 adds the 23.6% and 76.4% levels. In mode 3 their texts are empty and
                     ' their lines and labels are skipped.
                     If tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(4) = 5 Then
-                        tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(6) = "23.6:%" & sigV236.ToString("#,##0.00")
+                        tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(6) = "23.6%:" & sigV236.ToString("#,##0.00")
                     Else
                         tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(6) = ""
                     End If

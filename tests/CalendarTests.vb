@@ -168,4 +168,28 @@ Public Class CalendarTests
              End Sub)
     End Sub
 
+    ' The holiday rules: one-off imperial days, substitute days before and after 2007, days between
+    ' two holidays, the moved 2020 days, and the exchange's own closing days.
+    <Fact>
+    Public Sub HolidayRules_NameEachKindOfClosingDay()
+        Dim h As New clsJapanHolidays
+        Dim name As String = ""
+        For Each c In {(#5/1/2019#, "即位の日"), (#4/30/2019#, "国民の休日"), (#5/4/2006#, "国民の休日"), (#3/21/2005#, "振替休日"),
+                       (#5/6/2008#, "振替休日"), (#7/24/2020#, "スポーツの日"), (#8/10/2020#, "山の日"), (#2/23/2020#, "天皇誕生日")}
+            Assert.True(h.JapanHolidays(c.Item1, name), c.Item2)
+            Assert.Equal(c.Item2, name)
+        Next
+        Assert.False(h.JapanHolidays(#12/23/2019#, name))
+        Assert.False(h.JapanHolidays(#10/12/2020#, name))
+        Assert.False(h.JapanHolidays(#5/7/2008#, name))
+        Assert.True(h.JPXHolidays(#12/31/2021#, name))
+        Assert.Equal("年末 休", name)
+        Assert.True(h.JPXHolidays(#1/7/1989#, name))
+        Assert.Equal("臨時 休", name)
+        Assert.False(h.JPXHolidays(#12/30/2021#, name))
+        Assert.True(h.JPXHolidays_SS(#1/9/2021#))
+        Assert.False(h.JPXHolidays_SS(#1/18/1986#))
+        Assert.True(h.JPXHolidays_SS(#1/10/1987#))
+    End Sub
+
 End Class

@@ -314,9 +314,14 @@ Public Class ChartTests
                  Dim f = Start()
                  Click(f, "btn_AverageSet_Click")
                  Assert.Equal({"5", "25", "75", "0"}, Enumerable.Range(1, 4).Select(Function(k) CType(GetM(f, "txt_Average_" & k), TextBox).Text))
+                 ' A period that is not a number is refused and nothing is saved.
+                 CType(GetM(f, "txt_Average_4"), TextBox).Text = "１０"
+                 Click(f, "btn_AverageDisp_Click")
+                 Assert.Equal({"半角数値で2～300または0を入力してください。Err_Fm33"}, dlg.Messages)
+                 Click(f, "btn_AverageSet_Click")
                  CType(GetM(f, "txt_Average_4"), TextBox).Text = "10"
                  Click(f, "btn_AverageDisp_Click")
-                 Assert.Equal({"平均線の設定を保存しました。"}, dlg.Messages)
+                 Assert.Equal("平均線の設定を保存しました。", dlg.Messages.Last())
                  Assert.Equal({"2" & vbTab & "75", "1" & vbTab & "25", "3" & vbTab & "10", "0" & vbTab & "5", "4" & vbTab & "0"},
                               File.ReadAllLines(GetM(f, "currentDir") & "/chart__set/M1.txt", SJis).Take(5))
                  Click(f, "btn_Left_Click")
@@ -324,6 +329,17 @@ Public Class ChartTests
                  Dim mean10 = Enumerable.Range(290, 10).Average(Function(i) Price(i)(3))
                  Assert.Equal(mean10, CDbl(averages(f.dispFinalIndex - f.dispInitIndex)(3)), 2)
                  Assert.Equal("10", CType(GetM(f, "txt_Average_3"), TextBox).Text.Split(":"c)(0))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AveragePeriods_AMissingFileIsReportedAndHidesTheAverages()
+        OnUi(Sub(dlg)
+                 Dim f = Start()
+                 File.Delete(GetM(f, "currentDir") & "/chart__set/M7.txt")
+                 Choose(f, "lst_DisplayType", "週足", "lst_DisplayType_Click")
+                 Assert.Equal({"平均線の設定データを取得できませんでした。Err_Fm36"}, dlg.Messages)
+                 Assert.False(CType(GetM(f, "txt_Average_1"), TextBox).Visible)
              End Sub)
     End Sub
 
@@ -408,6 +424,11 @@ Public Class ChartTests
                  CallM(f, "Form1_KeyDown", f, New KeyEventArgs(Keys.Delete))
                  Assert.Equal(2, Items(f, "tPoint").Count)
                  Assert.Empty(Items(f, "tLinePP"))
+                 ' With nothing selected the button closes the memo pad.
+                 Click(f, "btn_NormalDisplay_Click")
+                 CallM(f, "メモ帳表示ToolStripMenuItem_Click", f, EventArgs.Empty)
+                 Click(f, "btn_Delete_Click")
+                 Assert.False(CType(GetM(f, "txt_Memo"), TextBox).Visible)
                  Assert.Empty(dlg.Messages)
              End Sub)
     End Sub
@@ -435,6 +456,7 @@ Public Class ChartTests
                  Mouse(f, "Move", 165, 145)
                  Mouse(f, "Up", 165, 145)
                  Assert.Equal({160, 140}, {stamps(0)(1), stamps(0)(2)})
+                 Assert.Equal(0, f.MemoGazouSelectedNo)
                  Dim saved = Path.Combine(NewDir(), "memo.txt")
                  dlg.SaveAs = saved
                  CallM(f, "メモ保存ToolStripMenuItem_Click", f, EventArgs.Empty)
@@ -442,6 +464,9 @@ Public Class ChartTests
                  CallM(f, "メモ閉じるToolStripMenuItem1_Click", f, EventArgs.Empty)
                  Assert.False(memo.Visible)
                  Assert.Equal(1, stamps.Count)
+                 ' The Delete key removes the selected stamp.
+                 CallM(f, "Form1_KeyDown", f, New KeyEventArgs(Keys.Delete))
+                 Assert.Empty(stamps)
                  Assert.Empty(dlg.Messages)
              End Sub)
     End Sub

@@ -15,8 +15,7 @@ Public Class ChartTests
         Dim dir = NewDir()
         CopyDir(Path.Combine(ExeDir, "chart__set"), Path.Combine(dir, "chart__set"))
         WriteStock(dir, Days)
-        Dim forms = GetType(Form1).Assembly.GetType("Tosho_Chart_NK225_2018Plus.My.MyProject").GetProperty("Forms", All).GetValue(Nothing, Nothing)
-        Dim f As Form1 = forms.GetType().GetProperty("Form1").GetValue(forms, Nothing)
+        Dim f = DefaultForm()
         DetachLoad(f)
         f.Show()
         f.KeyPreview = True
@@ -81,6 +80,12 @@ Public Class ChartTests
         CType(GetM(f, "txt_Memo"), TextBox).Visible = False
         CallM(f, "selDisplayData", "init")
         Return f
+    End Function
+
+    ''' <summary>My.Forms.Form1 of this thread, the instance the chart's classes call.</summary>
+    Private Shared Function DefaultForm() As Form1
+        Dim forms = GetType(Form1).Assembly.GetType("Tosho_Chart_NK225_2018Plus.My.MyProject").GetProperty("Forms", All).GetValue(Nothing, Nothing)
+        Return forms.GetType().GetProperty("Form1").GetValue(forms, Nothing)
     End Function
 
     ''' <summary>Calls a clsDataProduct method on the daily arrays and stores what it returns ByRef in the fields named.</summary>
@@ -510,8 +515,7 @@ Public Class ChartTests
                      Next
                      s(i) = 1000 + i
                  Next
-                 Dim forms = GetType(Form1).Assembly.GetType("Tosho_Chart_NK225_2018Plus.My.MyProject").GetProperty("Forms", All).GetValue(Nothing, Nothing)
-                 CType(forms.GetType().GetProperty("Form1").GetValue(forms, Nothing), Form1).kitenDate = d(2)
+                 DefaultForm().kitenDate = d(2)
                  Dim product As New clsDataProduct
                  Dim a = New Object() {d, v, s}.Concat(Enumerable.Repeat(Of Object)(Nothing, 24)).ToArray()
                  For i = 5 To 26 Step 4

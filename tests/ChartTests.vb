@@ -17,68 +17,72 @@ Public Class ChartTests
         WriteStock(dir, Days)
         Dim f = DefaultForm()
         DetachLoad(f)
+        AddHandler f.Load,
+            Sub()
+                f.KeyPreview = True
+                f.WindowState = FormWindowState.Maximized
+                Dim panel As Panel = GetM(f, "Panel1"), pic As PictureBox = GetM(f, "PictureBox1")
+                panel.Size = New Size(f.ClientRectangle.Width, f.ClientRectangle.Height - 160)
+                pic.Size = panel.Size
+                SetM(f, "pbw", CSng(pic.Width))
+                SetM(f, "pbh", CSng(pic.Height))
+                f.ipbw = pic.Width
+                f.ipbh = pic.Height
+                SetM(f, "DekidakaArea_H", CInt(pic.Height * 0.25))
+                ' The expiry check stands here in Form1_Load; what follows are the steps after it.
+                SetM(f, "currentDir", dir)
+                Dim csv As New clsReadcsvfile
+                SetM(f, "clsReadCSV", csv)
+                f.kitenDate = Date.Parse(csv.calc_CSVFile(dir & "\chart__set\KitenDate.csv")(1)(0))
+                Dim recs As String()() = csv.calc_CSVResoucesAndFile(Resource(GetType(Form1), "r_StockData"), dir & "\stockdata\nk225from202001.csv")
+                SetM(f, "csvResourceData_Count", csv.RcsvDataCount)
+                SetM(f, "csvReadData_Count", csv.csvDataCount)
+                Dim n = recs.Length - 2
+                Dim d(n) As Date, v(n, 3) As Single, s(n) As Single
+                For i = 0 To n
+                    d(i) = Date.Parse(recs(i + 1)(0))
+                    For j = 0 To 3
+                        v(i, j) = Single.Parse(recs(i + 1)(j + 1))
+                    Next
+                    If recs(i + 1).Length >= 6 Then s(i) = Single.Parse(recs(i + 1)(5))
+                Next
+                SetM(f, "DataDay1_d", d)
+                SetM(f, "DataDay1_v", v)
+                SetM(f, "DataDay1_s", s)
+                Dim product As New clsDataProduct
+                SetM(f, "DataProduct", product)
+                Bars(f, product, "calc248", {"2", "4", "8", "16", "32", "64"}.SelectMany(Function(b) {"DataDay" & b & "_d", "DataDay" & b & "_v", "DataDay" & b & "_Nokori", "DataDay" & b & "_s"}))
+                Bars(f, product, "calcWM", {"DataDayW_d", "DataDayW_v", "DataDayW_s", "DataDayM_d", "DataDayM_v", "DataDayM_s"})
+                Dim table As String()() = csv.calc_CSVResouces(Resource(GetType(Form1), "r_seirekitaiou1949"))
+                SetM(f, "csvRecords_rSeirekitaiou", table)
+                Dim yearIndex As Integer() = GetM(f, "DataDay1_EachYearIndex")
+                Dim years = 1
+                For i = 0 To n - 1
+                    If d(i).Year <> d(i + 1).Year Then
+                        years += 1
+                        yearIndex(years - 1) = i + 1
+                    End If
+                Next
+                SetM(f, "DataDay1_YearCount", years)
+                Dim list As ListBox = GetM(f, "LB_Year2")
+                For i = 2 To years + 1
+                    list.Items.Add(table(i)(0) + " (" + table(i)(1) + ") ")
+                Next
+                list.Items.Add("-")
+                list.SelectedIndex = years
+                CType(GetM(f, "lst_DisplayNmbr"), ListBox).Items.AddRange({"30", "60", "75", "150", "300", "600", "1200"})
+                CType(GetM(f, "lst_DisplayNmbr"), ListBox).SelectedItem = "150"
+                CType(GetM(f, "lst_DisplayType"), ListBox).Items.AddRange({"日足", "週足", "月足", "2日足", "4日足", "8日足", "16日足", "32日足", "64日足"})
+                CType(GetM(f, "lst_DisplayType"), ListBox).SelectedItem = "日足"
+                pic.Image = New Bitmap(f.ipbw, f.ipbh)
+                CallM(f, "AverageSetColorOpen")
+                SetM(f, "Average_Label", Enumerable.Range(1, 10).Select(Function(k) CType(GetM(f, "lbl_Average_" & k), Label)).ToArray())
+                SetM(f, "Average_TextBox", Enumerable.Range(1, 10).Select(Function(k) CType(GetM(f, "txt_Average_" & k), TextBox)).ToArray())
+                Lines(f).To_NormalDisplay()
+                CType(GetM(f, "txt_Memo"), TextBox).Visible = False
+                CallM(f, "selDisplayData", "init")
+            End Sub
         f.Show()
-        f.KeyPreview = True
-        f.WindowState = FormWindowState.Maximized
-        Dim panel As Panel = GetM(f, "Panel1"), pic As PictureBox = GetM(f, "PictureBox1")
-        panel.Size = New Size(f.ClientRectangle.Width, f.ClientRectangle.Height - 160)
-        pic.Size = panel.Size
-        SetM(f, "pbw", CSng(pic.Width))
-        SetM(f, "pbh", CSng(pic.Height))
-        f.ipbw = pic.Width
-        f.ipbh = pic.Height
-        SetM(f, "DekidakaArea_H", CInt(pic.Height * 0.25))
-        SetM(f, "currentDir", dir)
-        Dim csv As New clsReadcsvfile
-        SetM(f, "clsReadCSV", csv)
-        f.kitenDate = Date.Parse(csv.calc_CSVFile(dir & "\chart__set\KitenDate.csv")(1)(0))
-        Dim recs As String()() = csv.calc_CSVResoucesAndFile(Resource(GetType(Form1), "r_StockData"), dir & "\stockdata\nk225from202001.csv")
-        SetM(f, "csvResourceData_Count", csv.RcsvDataCount)
-        SetM(f, "csvReadData_Count", csv.csvDataCount)
-        Dim n = recs.Length - 2
-        Dim d(n) As Date, v(n, 3) As Single, s(n) As Single
-        For i = 0 To n
-            d(i) = Date.Parse(recs(i + 1)(0))
-            For j = 0 To 3
-                v(i, j) = Single.Parse(recs(i + 1)(j + 1))
-            Next
-            If recs(i + 1).Length >= 6 Then s(i) = Single.Parse(recs(i + 1)(5))
-        Next
-        SetM(f, "DataDay1_d", d)
-        SetM(f, "DataDay1_v", v)
-        SetM(f, "DataDay1_s", s)
-        Dim product As New clsDataProduct
-        SetM(f, "DataProduct", product)
-        Bars(f, product, "calc248", {"2", "4", "8", "16", "32", "64"}.SelectMany(Function(b) {"DataDay" & b & "_d", "DataDay" & b & "_v", "DataDay" & b & "_Nokori", "DataDay" & b & "_s"}))
-        Bars(f, product, "calcWM", {"DataDayW_d", "DataDayW_v", "DataDayW_s", "DataDayM_d", "DataDayM_v", "DataDayM_s"})
-        Dim table As String()() = csv.calc_CSVResouces(Resource(GetType(Form1), "r_seirekitaiou1949"))
-        SetM(f, "csvRecords_rSeirekitaiou", table)
-        Dim yearIndex As Integer() = GetM(f, "DataDay1_EachYearIndex")
-        Dim years = 1
-        For i = 0 To n - 1
-            If d(i).Year <> d(i + 1).Year Then
-                years += 1
-                yearIndex(years - 1) = i + 1
-            End If
-        Next
-        SetM(f, "DataDay1_YearCount", years)
-        Dim list As ListBox = GetM(f, "LB_Year2")
-        For i = 2 To years + 1
-            list.Items.Add(table(i)(0) + " (" + table(i)(1) + ") ")
-        Next
-        list.Items.Add("-")
-        list.SelectedIndex = years
-        CType(GetM(f, "lst_DisplayNmbr"), ListBox).Items.AddRange({"30", "60", "75", "150", "300", "600", "1200"})
-        CType(GetM(f, "lst_DisplayNmbr"), ListBox).SelectedItem = "150"
-        CType(GetM(f, "lst_DisplayType"), ListBox).Items.AddRange({"日足", "週足", "月足", "2日足", "4日足", "8日足", "16日足", "32日足", "64日足"})
-        CType(GetM(f, "lst_DisplayType"), ListBox).SelectedItem = "日足"
-        pic.Image = New Bitmap(f.ipbw, f.ipbh)
-        CallM(f, "AverageSetColorOpen")
-        SetM(f, "Average_Label", Enumerable.Range(1, 10).Select(Function(k) CType(GetM(f, "lbl_Average_" & k), Label)).ToArray())
-        SetM(f, "Average_TextBox", Enumerable.Range(1, 10).Select(Function(k) CType(GetM(f, "txt_Average_" & k), TextBox)).ToArray())
-        Lines(f).To_NormalDisplay()
-        CType(GetM(f, "txt_Memo"), TextBox).Visible = False
-        CallM(f, "selDisplayData", "init")
         Return f
     End Function
 

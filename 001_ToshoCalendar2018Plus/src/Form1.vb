@@ -375,18 +375,21 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
             'ダイアログを表示する
             If sfd.ShowDialog() = DialogResult.OK Then
                 '選択によって、保存するイメージの保存形式を選択
-                If sfd.FilterIndex = 1 Then
-                    'Pngで保存する
-                    img.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                ElseIf sfd.FilterIndex = 2 Then
-                    'Jpegで保存する
-                    img.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                ElseIf sfd.FilterIndex = 3 Then
-                    'Bmpで保存する
-                    img.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                Else
+                ' The image goes through the stream the dialog opens, so the file lands where the dialog says.
+                Using fs = sfd.OpenFile()
+                    If sfd.FilterIndex = 1 Then
+                        'Pngで保存する
+                        img.Save(fs, System.Drawing.Imaging.ImageFormat.Png)
+                    ElseIf sfd.FilterIndex = 2 Then
+                        'Jpegで保存する
+                        img.Save(fs, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    ElseIf sfd.FilterIndex = 3 Then
+                        'Bmpで保存する
+                        img.Save(fs, System.Drawing.Imaging.ImageFormat.Bmp)
+                    Else
 
-                End If
+                    End If
+                End Using
             End If
 
             Me.BackColor = bcol
@@ -888,7 +891,7 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
                         lbl_StockValue(i, j).Text = ""
 
 
-                        lbl_StockValue(i, j).Size = New Size(130, 14)
+                        lbl_StockValue(i, j).Size = New Size(130, 15)
 
                         'Borderをあり（テスト）
                         lbl_StockValue(i, j).BorderStyle = BorderStyle.FixedSingle

@@ -463,14 +463,17 @@ Partial Public Class Form1
             If SFD1.ShowDialog() = DialogResult.OK Then
                 ' FilterIndex is 1-based and follows the order of Filter: Png, Jpeg, Bmp.
                 ' Reordering Filter means reordering these branches.
-                If SFD1.FilterIndex = 1 Then
-                    PictureBox1.Image.Save(SFD1.FileName, System.Drawing.Imaging.ImageFormat.Png)
-                ElseIf SFD1.FilterIndex = 2 Then
-                    PictureBox1.Image.Save(SFD1.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                ElseIf SFD1.FilterIndex = 3 Then
-                    PictureBox1.Image.Save(SFD1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
-                Else
-                End If
+                ' The image goes through the stream the dialog opens, so the file lands where the dialog says.
+                Using fs = SFD1.OpenFile()
+                    If SFD1.FilterIndex = 1 Then
+                        PictureBox1.Image.Save(fs, System.Drawing.Imaging.ImageFormat.Png)
+                    ElseIf SFD1.FilterIndex = 2 Then
+                        PictureBox1.Image.Save(fs, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    ElseIf SFD1.FilterIndex = 3 Then
+                        PictureBox1.Image.Save(fs, System.Drawing.Imaging.ImageFormat.Bmp)
+                    Else
+                    End If
+                End Using
             End If
         Catch
             MessageBox.Show("Menu_Imagesave_Clickエラー。Err_Fm42")

@@ -168,6 +168,21 @@ Public Class CalendarTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ImageSave_WritesTheWindowAsJpegIntoTheImageFolder()
+        OnUi(Sub(d)
+                 Dim f = Start(Weekdays(#1/6/2020#, 19, Closed2020), 2020)
+                 CallM(f, "Menu_ImageSave_Click", f, EventArgs.Empty)
+                 Dim files = Directory.GetFiles(Path.Combine(GetM(f, "currentDir"), "calendar_Imagefolder"))
+                 Assert.Equal({"2020年カレンダー.Jpeg"}, files.Select(Function(x) Path.GetFileName(x)))
+                 Using img = Image.FromFile(files(0))
+                     Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, img.RawFormat.Guid)
+                     Assert.Equal(New Size(910, 760), img.Size)
+                 End Using
+                 Assert.Empty(d.Messages)
+             End Sub)
+    End Sub
+
     ' The holiday rules: one-off imperial days, substitute days before and after 2007, days between
     ' two holidays, the moved 2020 days, and the exchange's own closing days.
     <Fact>

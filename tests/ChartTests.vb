@@ -14,8 +14,9 @@ Public Class ChartTests
     Private Shared Function Start() As Form1
         Dim dir = NewDir()
         CopyDir(Path.Combine(ExeDir, "chart__set"), Path.Combine(dir, "chart__set"))
+        Directory.CreateDirectory(Path.Combine(dir, "chart_imagefolder"))
         WriteStock(dir, Days)
-        Dim f = DefaultForm()
+        Dim f As Form1 = DefaultForm(GetType(Form1))
         DetachLoad(f)
         AddHandler f.Load,
             Sub()
@@ -84,12 +85,6 @@ Public Class ChartTests
             End Sub
         f.Show()
         Return f
-    End Function
-
-    ''' <summary>My.Forms.Form1 of this thread, the instance the chart's classes call.</summary>
-    Private Shared Function DefaultForm() As Form1
-        Dim forms = GetType(Form1).Assembly.GetType("Tosho_Chart_NK225_2018Plus.My.MyProject").GetProperty("Forms", All).GetValue(Nothing, Nothing)
-        Return forms.GetType().GetProperty("Form1").GetValue(forms, Nothing)
     End Function
 
     ''' <summary>Calls a clsDataProduct method on the daily arrays and stores what it returns ByRef in the fields named.</summary>
@@ -507,6 +502,21 @@ Public Class ChartTests
     End Sub
 
     <Fact>
+    Public Sub ImageSave_WritesTheChartAsPngIntoTheImageFolder()
+        OnUi(Sub(dlg)
+                 Dim f = Start()
+                 Click(f, "Menu_Imagesave_Click")
+                 Dim files = Directory.GetFiles(Path.Combine(GetM(f, "currentDir"), "chart_imagefolder"))
+                 Assert.Equal({"日足_" & Date.Now.ToString("yyyyMMdd") & ".Png"}, files.Select(Function(x) Path.GetFileName(x)))
+                 Using img = Image.FromFile(files(0))
+                     Assert.Equal(Imaging.ImageFormat.Png.Guid, img.RawFormat.Guid)
+                     Assert.Equal(CType(GetM(f, "PictureBox1"), PictureBox).Image.Size, img.Size)
+                 End Using
+                 Assert.Empty(dlg.Messages)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DataProduct_MakesNDayWeeklyAndMonthlyBarsFromTheStartDate()
         OnUi(Sub(dlg)
                  ' Two weeks and a day, Mon 2020/01/27 to Mon 2020/02/10; the start date is the third day.
@@ -519,7 +529,7 @@ Public Class ChartTests
                      Next
                      s(i) = 1000 + i
                  Next
-                 DefaultForm().kitenDate = d(2)
+                 CType(DefaultForm(GetType(Form1)), Form1).kitenDate = d(2)
                  Dim product As New clsDataProduct
                  Dim a = New Object() {d, v, s}.Concat(Enumerable.Repeat(Of Object)(Nothing, 24)).ToArray()
                  For i = 5 To 26 Step 4

@@ -70,6 +70,12 @@ Public Module Harness
         If err IsNot Nothing Then err.Throw()
     End Sub
 
+    ''' <summary>My.Forms.Form1 of the program that holds type t, on this thread: the instance its own Main runs.</summary>
+    Public Function DefaultForm(t As Type) As Form
+        Dim forms = t.Assembly.GetType(t.Namespace & ".My.MyProject").GetProperty("Forms", All).GetValue(Nothing, Nothing)
+        Return forms.GetType().GetProperty("Form1").GetValue(forms, Nothing)
+    End Function
+
     Public Function NewDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "tosho-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(d)
@@ -115,13 +121,15 @@ End Module
 
 ''' <summary>
 ''' Answers the modal dialogs opened on its thread: a message box is recorded in Messages and
-''' closed, a save dialog gets SaveAs as its file name, any other dialog gets OK.
+''' answered with its Reply button, or closed; a save dialog gets SaveAs as its file name, or keeps
+''' the offered one; any other dialog gets OK.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
 
     Public ReadOnly Messages As New List(Of String)
     Public SaveAs As String
+    Public Reply As String
     Public Event Shown(text As String)
     Private WithEvents Answerer As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
 
@@ -132,11 +140,12 @@ Public Class Dialogs
             If text IsNot Nothing Then
                 Messages.Add(text.GetValue(fm))
                 RaiseEvent Shown(text.GetValue(fm))
-                fm.Close()
+                Dim button = fm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = Reply)
+                If button IsNot Nothing Then button.PerformClick() Else fm.Close()
             ElseIf ok Is Nothing Then
                 fm.Close()
             Else
-                If ok.Text = "Save" Then fm.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = SaveAs
+                If ok.Text = "Save" AndAlso SaveAs IsNot Nothing Then fm.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = SaveAs
                 ok.PerformClick()
             End If
         Next

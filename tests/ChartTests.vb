@@ -189,6 +189,10 @@ Public Class ChartTests
                  Choose(f, "lst_DisplayType", "日足", "lst_DisplayType_Click")
                  Assert.Equal(300, f.dispFinalIndex)
                  Assert.Equal(Days.Last().ToString("yyyy/MM/dd(ddd)"), f.displaydata_DayX(f.dispFinalIndex - f.dispInitIndex)(0))
+                 ' On a chart narrower than 1200 bars and the 60-pixel margin, each bar is 1 pixel wide.
+                 SetM(f, "pbw", 1000.0F)
+                 Choose(f, "lst_DisplayNmbr", "1200", "lst_DisplayNmbr_Click")
+                 Assert.Equal({1, 940}, {f.candleW, f.displaydata_DayX.Count})
                  Assert.Empty(dlg.Messages)
              End Sub)
     End Sub
@@ -428,6 +432,14 @@ Public Class ChartTests
                  CallM(f, "Form1_KeyDown", f, New KeyEventArgs(Keys.Delete))
                  Assert.Equal(2, Items(f, "tPoint").Count)
                  Assert.Empty(Items(f, "tLinePP"))
+                 ' A click far above a line between adjacent bars does not select it.
+                 AddPoint(f, 71)
+                 Dim q As Object() = Items(f, "tPoint")(2)
+                 Drag(f, "btn_LinePPSet_Click", p(2), q)
+                 Assert.Single(Items(f, "tLinePP"))
+                 Mouse(f, "Down", q(0) - 4, 10)
+                 Assert.Equal(-99, Lines(f).tLinePPSelectedNo)
+                 Mouse(f, "Up", 0, 0)
                  ' With nothing selected the button closes the memo pad.
                  Click(f, "btn_NormalDisplay_Click")
                  CallM(f, "メモ帳表示ToolStripMenuItem_Click", f, EventArgs.Empty)

@@ -25,7 +25,7 @@ Partial Public Class Form1
             displayNmbr = CType(lst_DisplayNmbr.Text, Integer)
             candleW = CType(Fix((pbw - 60) / displayNmbr), Integer)
 
-            If candleW < 0 Then
+            If candleW < 1 Then
                 candleW = 1
             End If
 

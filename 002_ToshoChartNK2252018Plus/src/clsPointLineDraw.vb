@@ -1278,6 +1278,8 @@ Public Class clsPointLineDraw
                 p_pY1 = tPoint.Item(p_tPointSelectedNo1)(1)
                 If p_pX0 <> p_pX1 Then
                     'Item2,3(PointX0,1)が同一の時は直交として認識
+                    p_pY2 = -99
+                    p_pY3 = -99
                 Else
                     p_pY2 = Form1.Fn_kabuVToBitmap(tLinePP.Item(p_tLinePPSelectedNo)(2))
                     p_pY3 = Form1.Fn_kabuVToBitmap(tLinePP.Item(p_tLinePPSelectedNo)(3))

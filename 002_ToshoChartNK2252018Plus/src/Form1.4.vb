@@ -423,6 +423,8 @@ Partial Public Class Form1
 
                             End If
                         End If
+                        myPen6.Dispose()
+                        tempBrush.Dispose()
                     Next
                 Next
 
@@ -439,6 +441,7 @@ Partial Public Class Form1
             PTLN.grDisplay_VFC(myGra, ipbw - 100, ipbh - 20 - DekidakaArea_H, Panel1.Location.X, Panel1.Location.Y)
 
             grDisplay_MemoGazou(myGra)
+            myGra.Dispose()
 
             ' Drawing into the image does not repaint the control, so a refresh is needed.
             PictureBox1.Refresh()

@@ -194,6 +194,7 @@ Partial Public Class Form1
                 arystr1 = .ReadFields()
                 alstr1.Add(arystr1)
             Loop
+            .Close()
         End With
         If AverageDisp_kind <> 0 Then
             Average_Set.Clear()
@@ -237,6 +238,7 @@ Partial Public Class Form1
                 arystr1 = .ReadFields()
                 alstr1.Add(arystr1)
             Loop
+            .Close()
         End With
 
             For i = 0 To alstr1.Count - 1
@@ -346,9 +348,10 @@ Partial Public Class Form1
             Try
                 If System.IO.File.Exists(s) Then
                     Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(Integer()))
-                    Dim rfs As New System.IO.FileStream(s, IO.FileMode.Open)
-                    clrdlg.CustomColors = DirectCast(serializer.Deserialize(rfs), Integer())
-                    rfs.Close()
+                    Using rfs As New System.IO.FileStream(s, IO.FileMode.Open)
+                        clrdlg.CustomColors = DirectCast(serializer.Deserialize(rfs), Integer())
+                        rfs.Close()
+                    End Using
                 End If
             Catch
                 MessageBox.Show("エラー colordata読み込みに失敗しました。終了します。Err_Fm38_ColorData")

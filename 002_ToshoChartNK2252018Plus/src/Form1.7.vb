@@ -23,6 +23,7 @@ Partial Public Class Form1
             txt_Memo_Contents = txt_Memo.Text
 
             If txt_Memo_Contents = "" Then
+                MemoGazouDrawFlag = False
             Else
                 ' Stamp position is the pad's position made relative to Panel1, so the box appears
                 ' where the pad sat. This assumes txt_Memo and Panel1 share the same parent.
@@ -211,7 +212,7 @@ Partial Public Class Form1
 
 
                 g.DrawRectangle(GrayPen, txt_Memo_X, txt_Memo_Y, z_strSize.Width, z_strSize.Height)
-                g.DrawString(txt_Memo_Contents, fnt, sldBr, txt_Memo_X, txt_Memo_Y)
+                g.DrawString(txt_Memo_Contents, fnt, sldBr, New RectangleF(txt_Memo_X, txt_Memo_Y, 1000, z_strSize.Height), sf)
 
 
                 ' Entry layout is {text, X, Y, width, height}, with X and Y relative to Panel1.
@@ -254,9 +255,14 @@ Partial Public Class Form1
                         g.DrawRectangle(GrayPen, tmp_int_X, tmp_int_Y, CInt(MemoGazou_ArrayList(i)(3)), CInt(MemoGazou_ArrayList(i)(4)))
                     End If
 
-                    g.DrawString(MemoGazou_ArrayList(i)(0), fnt, sldBr, tmp_int_X, tmp_int_Y)
+                    g.DrawString(MemoGazou_ArrayList(i)(0), fnt, sldBr, New RectangleF(tmp_int_X, tmp_int_Y, 1000, MemoGazou_ArrayList(i)(4)), sf)
                 Next
             End If
+            fnt.Dispose()
+            sf.Dispose()
+            sldBr.Dispose()
+            GrayPen.Dispose()
+            bpen.Dispose()
 
         Catch ex As Exception
             MessageBox.Show("grDisplay_MemoGazouエラー。Err_Fm53")

@@ -2428,7 +2428,9 @@ Public Class clsPointLineDraw
                         pX2 = pX0 + tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(2) '右方向.線終点
                         iDayPeriod = pX1 - tLineFibonacci.Item(p_tLineFibonacciSelectedNo)(3) '左方向.線終点
                     Else
-                        '同一Pointの場合は何もしない
+                        '同一Xの場合は延長なし
+                        iDayPeriod = pX0
+                        pX2 = pX1
                     End If
 
                     '値0:0%,236%,382%,50%,618%,764%,100%表示
@@ -2571,6 +2573,9 @@ Public Class clsPointLineDraw
                 ElseIf p_pX0 > p_pX1 Then '右方向に＆左方向に、延長(sigV0>sigV100)
                     p_pX3 = p_pX0 + tLineFibonacci.Item(i)(2)
                     p_pX2 = p_pX1 - tLineFibonacci.Item(i)(3)
+                Else
+                    p_pX2 = p_pX0
+                    p_pX3 = p_pX1
                 End If
                 ' Level Ys are computed the same way as in grDisplay_tLineFibonacci, so a click
                 ' matches what is drawn.

@@ -97,30 +97,31 @@ Public Class clsReadcsvfile
 
         Try
 
-            Dim parser As New TextFieldParser(p_csvFileName, Encoding.GetEncoding(932)) '#932-ShiftJis
-            parser.TextFieldType = FieldType.Delimited
-            parser.Delimiters = New String() {","}
-            parser.HasFieldsEnclosedInQuotes = True
-            parser.TrimWhiteSpace = True
+            Using parser As New TextFieldParser(p_csvFileName, Encoding.GetEncoding(932)) '#932-ShiftJis
+                parser.TextFieldType = FieldType.Delimited
+                parser.Delimiters = New String() {","}
+                parser.HasFieldsEnclosedInQuotes = True
+                parser.TrimWhiteSpace = True
 
-            Dim fields As String()
+                Dim fields As String()
 
-            While (Not parser.EndOfData)
+                While (Not parser.EndOfData)
 
-                fields = parser.ReadFields
+                    fields = parser.ReadFields
 
-                ' Rows whose first field is empty are skipped here. The resource loader keeps
-                ' every row.
-                If fields(0) = "" Then
-                    Continue While
-                Else
-                    p_dummyRecords.Add(fields)
-                    Continue While
-                End If
+                    ' Rows whose first field is empty are skipped here. The resource loader keeps
+                    ' every row.
+                    If fields(0) = "" Then
+                        Continue While
+                    Else
+                        p_dummyRecords.Add(fields)
+                        Continue While
+                    End If
 
-            End While
+                End While
 
-            parser.Close()
+                parser.Close()
+            End Using
 
         Catch ex As System.Exception
 

@@ -18,7 +18,6 @@ Public Class CalendarTests
         CopyDir(Path.Combine(ExeDir, "calendar__set"), Path.Combine(dir, "calendar__set"))
         File.AppendAllText(Path.Combine(dir, "calendar__set", "d_例外_open_Day.csv"), String.Concat(openDays.Select(Function(o) o.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture) & ",開場" & vbCrLf)), SJis)
         WriteStock(dir, days)
-        Environment.CurrentDirectory = dir
         Dim f As New Form1
         DetachLoad(f)
         AddHandler f.Load,
@@ -32,13 +31,13 @@ Public Class CalendarTests
                 SetM(f, "clsReadCSV", csv)
                 Dim table As String()() = csv.calc_CSVResouces(Resource(GetType(Form1), "r_seirekitaiou1949"))
                 SetM(f, "csvRecords_rSeirekitaiou", table)
-                Dim stock As String()() = csv.calc_CSVResoucesAndFile(Resource(GetType(Form1), "r_StockData"), ".\\stockdata\nk225from202001.csv")
+                Dim stock As String()() = csv.calc_CSVResoucesAndFile(Resource(GetType(Form1), "r_StockData"), dir & "\stockdata\nk225from202001.csv")
                 SetM(f, "csvRecords_rStockData", stock)
                 SetM(f, "rNK225_1stDate", Date.Parse(stock(1)(0)))
-                Dim close As String()() = csv.calc_CSVFile(".\\calendar__set\d_例外_close_Day.csv")
+                Dim close As String()() = csv.calc_CSVFile(dir & "\calendar__set\d_例外_close_Day.csv")
                 SetM(f, "csvRecords_ReigaiClose", close)
                 SetM(f, "ReigaiCloseCount", close.Length - 1)
-                Dim open As String()() = csv.calc_CSVFile(".\\calendar__set\d_例外_open_Day.csv")
+                Dim open As String()() = csv.calc_CSVFile(dir & "\calendar__set\d_例外_open_Day.csv")
                 SetM(f, "csvRecords_ReigaiOpen", open)
                 SetM(f, "ReigaiOpenCount", open.Length - 1)
                 SetM(f, "clsHoliday", New clsJapanHolidays)

@@ -204,16 +204,14 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
             'Read: Read*** ファイルを探す。　なければ ダイアログを出し、終了する。
 
             Dim FolderPath As String = currentDir & readCSVfolderName
-            ' The read uses a path relative to the current directory, while the existence check
-            ' uses the assembly's folder. It assumes the app starts in its own folder.
-            Const ReadCsvfilePath As String = ".\\stockdata\nk225from202001.csv" '相対パス
+            ' The check and the read both use the assembly's folder, wherever the app is started from.
             Dim FilePath As String = currentDir & "\stockdata\nk225from202001.csv"
             If Directory.Exists(FolderPath) Then
                 'フォルダーが存在するとき
                 '金額データファイル
 
                 If File.Exists(FilePath) Then
-                    csvRecords_rStockData = clsReadCSV.calc_CSVResoucesAndFile(My.Resources.r_StockData, ReadCsvfilePath)
+                    csvRecords_rStockData = clsReadCSV.calc_CSVResoucesAndFile(My.Resources.r_StockData, FilePath)
 
                     '他のデータに比べて、該当ファイルが新しくなっており、比較に使う業数が異なるため、条件分岐の記述を変更する
                     If IsDate(csvRecords_rStockData(1)(0)) Then
@@ -240,15 +238,13 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
 
             'NewCallendar用　テンプレートCSVファイル
             Dim FolderPath2 As String = currentDir & readCSVfolderSetName
-            Const ReadCsvfilePath_Reigai As String = ".\\calendar__set\d_例外_close_Day.csv" '相対パス
-            Const ReadCsvfilePath_ReigaiOpen As String = ".\\calendar__set\d_例外_open_Day.csv" '相対パス
             Dim FilePath_Reigai As String = currentDir & "\calendar__set\d_例外_close_Day.csv"
             Dim FilePath_ReigaiOpen As String = currentDir & "\calendar__set\d_例外_open_Day.csv"
             If Directory.Exists(FolderPath2) Then
                 'フォルダーが存在するとき
                 'クローズ例外日付
                 If File.Exists(FilePath_Reigai) Then
-                    csvRecords_ReigaiClose = clsReadCSV.calc_CSVFile(ReadCsvfilePath_Reigai)
+                    csvRecords_ReigaiClose = clsReadCSV.calc_CSVFile(FilePath_Reigai)
 
                     'クローズ例外日付　日付チェック
                     ReigaiCloseCount = csvRecords_ReigaiClose.Length - 1
@@ -264,7 +260,7 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
 
                 'オープン休業日
                 If File.Exists(FilePath_ReigaiOpen) Then
-                    csvRecords_ReigaiOpen = clsReadCSV.calc_CSVFile(ReadCsvfilePath_ReigaiOpen)
+                    csvRecords_ReigaiOpen = clsReadCSV.calc_CSVFile(FilePath_ReigaiOpen)
 
                     'オープン例外日付　日付チェック
                     ReigaiOpenCount = csvRecords_ReigaiOpen.Length - 1
@@ -340,11 +336,12 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
         'Formのイメージを保存する
         Try
             Dim bcol As Color = Me.BackColor
-            ' The background is white only while the bitmap is drawn, then restored below.
+            ' The background is white only while the bitmap is drawn.
             Me.BackColor = Color.White
             Dim img As New Bitmap(Me.Width, Me.Height)
             '現在表示されているFormのスクリーンショットを撮る
             Me.DrawToBitmap(img, New Rectangle(0, 0, Me.Width, Me.Height))
+            Me.BackColor = bcol
             'SaveFileDialogクラスのインスタンスを作成
             Dim sfd As New SaveFileDialog()
             '保存先のファイル名として、表示中の年とタブ名を指定する
@@ -391,8 +388,6 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
                     End If
                 End Using
             End If
-
-            Me.BackColor = bcol
 
             'リソースを解放する
             img.Dispose()
@@ -753,20 +748,22 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
                                                     ' Unlike the other reads, this parse has no IsDate
                                                     ' check. A bad date here is caught by the outer
                                                     ' Catch, which stops the whole display.
-                                                    tempDate = Date.Parse(csvRecords_rStockData(iNK225data)(0))
+                                                    If iNK225data < NK225dataCount Then tempDate = Date.Parse(csvRecords_rStockData(iNK225data)(0))
                                                     If Date.Compare(tempDate2, tempDate) = 0 Then
                                                         'StockValue表示
                                                         Call StockValueExpress(j, day_num - 1, day_dayOfWeekAssist, Color.Black, csvRecords_rStockData(iNK225data)(4).ToString & "円")
                                                         iNK225data = iNK225data + 1
                                                         Exit For
-                                                    ElseIf m2 < 98 Then
+                                                    ElseIf m2 < 98 And iNK225data < NK225dataCount - 1 Then
                                                         'SKIP
                                                     Else
                                                         'メッセージBoxを表示する
                                                         MsgBox(tempDate2.ToString("yyyy/MM/dd") & "に相当するデータがありません。CSVデータをチェックしてください。")
                                                         'StockValue表示
                                                         Call StockValueExpress(j, day_num - 1, day_dayOfWeekAssist, Color.Black, "?????")
-                                                        Exit Sub
+                                                        ' Only the unexpected row is passed over, so the following days still find their rows.
+                                                        iNK225data = iNK225data - m2
+                                                        Exit For
                                                     End If
                                                 Next
                                             End If

@@ -75,28 +75,29 @@ Public Class clsReadcsvfile
         '' CSVファイル名を指定して開く
         Try
             ' Code page 932 is Shift_JIS, so the file must be in that encoding.
-            Dim parser As New TextFieldParser(p_csvFileName, System.Text.Encoding.GetEncoding(932))
+            Using parser As New TextFieldParser(p_csvFileName, System.Text.Encoding.GetEncoding(932))
 
-            '' フィールドを','で区切るように設定
-            parser.TextFieldType = FieldType.Delimited
-            parser.Delimiters = New String() {","}
+                '' フィールドを','で区切るように設定
+                parser.TextFieldType = FieldType.Delimited
+                parser.Delimiters = New String() {","}
 
-            '' "で囲まれたフィールドに対応
-            parser.HasFieldsEnclosedInQuotes = True
+                '' "で囲まれたフィールドに対応
+                parser.HasFieldsEnclosedInQuotes = True
 
-            '' フィールドの前後にスペースをカットする場合
-            parser.TrimWhiteSpace = True
+                '' フィールドの前後にスペースをカットする場合
+                parser.TrimWhiteSpace = True
 
-            Do While Not (parser.EndOfData)
-                Dim currRecord As String() = parser.ReadFields()
-                ' Rows whose first field is empty are skipped here, but the resource loader keeps
-                ' such rows.
-                If currRecord(0) = "" Then
-                Else
-                    p_dummyRecords.Add(currRecord)
-                End If
-            Loop
-            parser.Close()
+                Do While Not (parser.EndOfData)
+                    Dim currRecord As String() = parser.ReadFields()
+                    ' Rows whose first field is empty are skipped here, but the resource loader keeps
+                    ' such rows.
+                    If currRecord(0) = "" Then
+                    Else
+                        p_dummyRecords.Add(currRecord)
+                    End If
+                Loop
+                parser.Close()
+            End Using
         Catch ex As Exception
             MessageBox.Show("CSVファイル読み取りに失敗しました。Err_Re04_csvLoad_Array")
         End Try

@@ -1,6 +1,12 @@
 Partial Class Form1
     Inherits System.Windows.Forms.Form
 
+#Region " 【クラス内 共通変数】 "
+
+    '---------------------------------------------------------------------------------------------------------
+    '   Formコントロール定義
+    '---------------------------------------------------------------------------------------------------------
+
     Friend WithEvents btn_Left As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
@@ -49,5 +55,7 @@ Partial Class Form1
     Friend WithEvents btn_NormalDisplay As System.Windows.Forms.Button
     Friend WithEvents btn_PointSetMode As System.Windows.Forms.Button
     Friend WithEvents btn_PointHigh As System.Windows.Forms.Button
+
+#End Region
 
 End Class

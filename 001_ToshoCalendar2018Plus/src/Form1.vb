@@ -205,7 +205,7 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
 
             Dim FolderPath As String = currentDir & readCSVfolderName
             ' The check and the read both use the assembly's folder, wherever the app is started from.
-            Dim FilePath As String = currentDir & "\stockdata\nk225from202001.csv"
+            Dim FilePath As String = FolderPath & "\" & readNewStockDataCSVfileName
             If Directory.Exists(FolderPath) Then
                 'フォルダーが存在するとき
                 '金額データファイル
@@ -238,8 +238,8 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
 
             'NewCallendar用　テンプレートCSVファイル
             Dim FolderPath2 As String = currentDir & readCSVfolderSetName
-            Dim FilePath_Reigai As String = currentDir & "\calendar__set\d_例外_close_Day.csv"
-            Dim FilePath_ReigaiOpen As String = currentDir & "\calendar__set\d_例外_open_Day.csv"
+            Dim FilePath_Reigai As String = FolderPath2 & "\" & readCSVfileReigaiClose
+            Dim FilePath_ReigaiOpen As String = FolderPath2 & "\" & readCSVfileReigaiOpen
             If Directory.Exists(FolderPath2) Then
                 'フォルダーが存在するとき
                 'クローズ例外日付
@@ -354,7 +354,7 @@ Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
                 sfd.FileName = currentExpressYear.Year.ToString & "年" & TabControl1.SelectedTab.Text
             Else
             End If
-            sfd.InitialDirectory = currentDir & "\calendar_Imagefolder\"
+            sfd.InitialDirectory = currentDir & imagefolderName & "\"
             'InitialDirectoryを起動ファイルにすると、ダイアログボックスにカレントディレクトリ内の.exeファイルは表示されてない
             'ファイルFilterで、以下のダイアログが開くときに選択できるファイルの種類。問題なし
             sfd.Filter = _

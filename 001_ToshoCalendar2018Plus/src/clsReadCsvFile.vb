@@ -71,7 +71,7 @@ Public Class clsReadcsvfile
 #End Region
 
 #Region "CSVまたはResoucesを読み取り配列に格納する"
-    Private Sub csvLoad_Array(ByRef p_dummyRecords As List(Of String()), p_csvFileName As String)
+    Private Sub csvLoad_Array(ByRef p_ListRecs As List(Of String()), p_csvFileName As String)
         '' CSVファイル名を指定して開く
         Try
             ' Code page 932 is Shift_JIS, so the file must be in that encoding.
@@ -93,7 +93,7 @@ Public Class clsReadcsvfile
                     ' such rows.
                     If currRecord(0) = "" Then
                     Else
-                        p_dummyRecords.Add(currRecord)
+                        p_ListRecs.Add(currRecord)
                     End If
                 Loop
                 parser.Close()
@@ -103,13 +103,12 @@ Public Class clsReadcsvfile
         End Try
     End Sub
 
-    Private Sub RcsvLoad_Array(ByRef p_dummyRecords As List(Of String()), ByRef p_MyResources As Object)
+    Private Sub RcsvLoad_Array(ByRef p_ListRecs As List(Of String()), ByRef p_MyResources As Object)
         '' CSVリソース名を指定して開く
         Try
-            Dim ResCsv As Object = p_MyResources
             ' The Object is converted to String for the StringReader. A non-text resource fails
             ' and is caught below.
-            Dim sr As New StringReader(ResCsv)
+            Dim sr As New StringReader(p_MyResources)
             Dim parser As New TextFieldParser(sr)
 
             '' フィールドを','で区切るように設定
@@ -126,7 +125,7 @@ Public Class clsReadcsvfile
 
             Do While Not parser.EndOfData
                 currRecord = parser.ReadFields()
-                p_dummyRecords.Add(currRecord)
+                p_ListRecs.Add(currRecord)
             Loop
             parser.Close()
         Catch ex As Exception

@@ -133,7 +133,7 @@ Partial Public Class Form1
             If AverageDisp_kind = 1 Then
                 ' One file per chart span. For example, DataDayXSelectedNo 7 gives
                 ' "\chart__set\M7.txt". AverageSetOpen builds the same path, so keep both in step.
-                fn = currentDir & "\chart__set\M" & DataDayXSelectedNo.ToString & ".txt"
+                fn = currentDir & ChartSetFolderName & "\M" & DataDayXSelectedNo.ToString & ".txt"
             ElseIf AverageDisp_kind = 2 Then
             End If
             Try
@@ -172,7 +172,7 @@ Partial Public Class Form1
         Try
         Dim fn As String = ""
         If AverageDisp_kind = 1 Then
-            fn = currentDir & "\chart__set\M" & DataDayXSelectedNo.ToString & ".txt"
+            fn = currentDir & ChartSetFolderName & "\M" & DataDayXSelectedNo.ToString & ".txt"
         ElseIf AverageDisp_kind = 2 Then
         Else
             ' With kind 0, Average_Set is left untouched and no file is opened.
@@ -218,7 +218,7 @@ Partial Public Class Form1
         Try
         Dim fn As String = ""
         If AverageDisp_kind = 1 Then
-            fn = currentDir & "\chart__set\AverageSetColorArry.txt"
+            fn = currentDir & ChartSetFolderName & "\AverageSetColorArry.txt"
         ElseIf AverageDisp_kind = 2 Then
         Else
             Exit Sub
@@ -341,7 +341,7 @@ Partial Public Class Form1
         Try
             Dim clrdlg As New ColorDialog ' ダイアログボックスを作成
             Dim _A, _B, _R, _G As Integer
-            Dim s As String = currentDir & "\chart__set\CustomColor.dat"
+            Dim s As String = currentDir & ChartSetFolderName & "\" & CustomColorData
 
             ' If CustomColor.dat cannot be read, the message is shown and the dialog opens with
             ' its default custom colours.
@@ -377,7 +377,7 @@ Partial Public Class Form1
 
                 Dim fn As String = ""
                 If AverageDisp_kind = 1 Then
-                    fn = currentDir & "\chart__set\AverageSetColorArry.txt"
+                    fn = currentDir & ChartSetFolderName & "\AverageSetColorArry.txt"
                 ElseIf AverageDisp_kind = 2 Then
                 Else
                 End If

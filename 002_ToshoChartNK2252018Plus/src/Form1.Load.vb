@@ -160,8 +160,8 @@ Partial Public Class Form1
         Try
             clsReadCSV = New clsReadcsvfile                     '日付データ        'csv読み込みの集合体
             'Kitendateファイルを読み込む --------
-            If System.IO.File.Exists(currentDir & "\chart__set\KitenDate.csv") Then
-                csvRecords_KitenDate = CType(clsReadCSV.calc_CSVFile(currentDir & "\chart__set\KitenDate.csv"), String()())
+            If System.IO.File.Exists(currentDir & ChartSetFolderName & "\" & readCSVfileKitenDate) Then
+                csvRecords_KitenDate = CType(clsReadCSV.calc_CSVFile(currentDir & ChartSetFolderName & "\" & readCSVfileKitenDate), String()())
                 ' Record 0 is the header, so the base date is the first field of record 1. The
                 ' file is optional; without it kitenDate keeps its prior value.
                 kitenDate = Date.Parse(csvRecords_KitenDate(1)(0))
@@ -177,7 +177,6 @@ Partial Public Class Form1
             '株価データの取り込みがうまくいかない場合は、NKdata202006.csvならそれを、NKdata.csvファイルを作成、dataサブフォルダーへ入れる。
             'リソースが優先的に読みこまれる。
             Dim Rbln_ExistDirectoryStockdata As Boolean                     '株価データ
-            Dim tmpSafeString As Object
 
             Rbln_ExistDirectoryStockdata = System.IO.Directory.Exists(currentDir & readCSVFolderName)
             If Rbln_ExistDirectoryStockdata = False Then
@@ -185,14 +184,14 @@ Partial Public Class Form1
                 Cursor.Current = Cursors.Default
                 System.Environment.Exit(0)
             Else
-                If Not System.IO.File.Exists(currentDir & "\stockdata\nk225from202001.csv") Then
+                If Not System.IO.File.Exists(currentDir & readCSVFolderName & "\" & readNewStockDataCSVfileName) Then
                     MsgBox("nk225from202001.csv ファイルを" & vbCrLf & currentDir & "\stockdata" & vbCrLf & "フォルダーへ入れてください。Err_Fm05")
                     Cursor.Current = Cursors.Default
                     System.Environment.Exit(0)
                 Else
                     ' Resource rows and file rows are read together. Both counts are kept, and the
                     ' resource count sets where the order check begins.
-                    csvRecords_rStockData = CType(clsReadCSV.calc_CSVResoucesAndFile((My.Resources.r_StockData), currentDir & "\stockdata\nk225from202001.csv"), String()())
+                    csvRecords_rStockData = CType(clsReadCSV.calc_CSVResoucesAndFile(My.Resources.r_StockData, currentDir & readCSVFolderName & "\" & readNewStockDataCSVfileName), String()())
                     csvResourceData_Count = clsReadCSV.RcsvDataCount
                     csvReadData_Count = clsReadCSV.csvDataCount
                 End If
@@ -318,7 +317,7 @@ Partial Public Class Form1
         '西暦対応データ読みとり
         Try
 
-            csvRecords_rSeirekitaiou = CType(clsReadCSV.calc_CSVResouces((My.Resources.r_seirekitaiou1949)), String()())
+            csvRecords_rSeirekitaiou = CType(clsReadCSV.calc_CSVResouces(My.Resources.r_seirekitaiou1949), String()())
             Dim ic1 As Integer
             ' EachYearIndex(k) holds the first daily index of the k-th year in the data. With a
             ' single row the loop does not run and the count stays 1. Indexes 0 to 249 in one year
@@ -375,16 +374,16 @@ Partial Public Class Form1
 
             ''ローソク足幅とローソクの数の逆算
             displayNmbr = CInt(lst_DisplayNmbr.Text)
-            ' 60 pixels of the picture width are kept out of the candle area. The width is rounded
+            ' MARGIN_W pixels of the picture width are kept out of the candle area. The width is rounded
             ' down, made even unless it is 1, and the count is then worked back from it, so the
             ' shown count can differ from the list. Width 1110 with 150 gives 1050 / 150 = 7,
             ' raised to 8, then 1050 / 8 = 131 candles.
-            candleW = CInt(Fix((pbw - 60) / displayNmbr))
+            candleW = CInt(Fix((pbw - MARGIN_W) / displayNmbr))
             If candleW < 0 Then candleW = 1
             If (candleW Mod 2) <> 0 And candleW <> 1 Then
                 candleW += 1
             End If
-            displayNmbr = CInt(Fix((pbw - 60) / candleW))
+            displayNmbr = CInt(Fix((pbw - MARGIN_W) / candleW))
 
             lst_DisplayType.Items.Add("日足")
             lst_DisplayType.Items.Add("週足")

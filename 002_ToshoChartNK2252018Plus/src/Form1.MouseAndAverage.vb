@@ -75,7 +75,7 @@ Partial Public Class Form1
             Me.Cursor = Cursors.UpArrow
         Else
             If PTLN.MouseDownVFixFlag = True Then  'チェックボックス：縦カーソル固定のチェックが入っていたら
-                Me.Cursor = CType(Cursors.NoMoveVert, System.Windows.Forms.Cursor)
+                Me.Cursor = Cursors.NoMoveVert
             Else
                 Me.Cursor = Cursors.Default   '途中から描画をキャンセルした場合に、カーソルを直線モードから戻す
             End If

@@ -23,7 +23,7 @@ Partial Public Class Form1
             LastdispFinalIndex = dispFinalIndex
 
             displayNmbr = CType(lst_DisplayNmbr.Text, Integer)
-            candleW = CType(Fix((pbw - 60) / displayNmbr), Integer)
+            candleW = CType(Fix((pbw - MARGIN_W) / displayNmbr), Integer)
 
             If candleW < 1 Then
                 candleW = 1
@@ -37,7 +37,7 @@ Partial Public Class Form1
             ' 1060 and 150 requested, (1000 / 150) is 6.67, which truncates to 6; 1000 / 6 gives
             ' 166 candles. Requesting 200 gives 5, which is rounded up to 6, so the result is also
             ' 166.
-            displayNmbr = CType(Fix((pbw - 60) / candleW), Integer)
+            displayNmbr = CType(Fix((pbw - MARGIN_W) / candleW), Integer)
 
             Dim i, j, k, l As Integer
             ' CType rounds halves to even, so 165 / 2 = 82.5 becomes 82.

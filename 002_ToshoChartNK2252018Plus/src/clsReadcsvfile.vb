@@ -12,14 +12,14 @@ Public Class clsReadcsvfile
     '#fileName は文字列を指定する
     Public Function calc_CSVFile(ByVal p_csvFileName As String) As Object
 
-        Dim dummyRecords = New List(Of String())()
+        Dim ListRecs = New List(Of String())()
         Dim records()() As String
 
         Try
             ' Read errors are caught inside csvLoad_Array, which shows Err_Re04. This method then
             ' returns the rows read so far, possibly an empty array, rather than Nothing.
-            csvLoad_Array(dummyRecords, p_csvFileName)
-            records = dummyRecords.ToArray
+            csvLoad_Array(ListRecs, p_csvFileName)
+            records = ListRecs.ToArray
 
             Return records
 
@@ -37,12 +37,12 @@ Public Class clsReadcsvfile
     '# p_MyResouces は Data-set として指定する。
     Public Function calc_CSVResouces(ByRef p_MyResources As Object) As Object
 
-        Dim dummyRecords = New List(Of String())()
+        Dim ListRecs = New List(Of String())()
         Dim records()() As String
 
         Try
-            RcsvLoad_Array(dummyRecords, p_MyResources)
-            records = dummyRecords.ToArray
+            RcsvLoad_Array(ListRecs, p_MyResources)
+            records = ListRecs.ToArray
 
             Return records
 
@@ -59,27 +59,27 @@ Public Class clsReadcsvfile
     '# p_MyResouces は Data-set として指定する。
     Public Function calc_CSVResoucesAndFile(ByRef p_MyResources As Object, ByVal p_csvFileName As String) As Object
 
-        Dim dummyRecords_resouces = New List(Of String())()
-        Dim dummyRecords_csvfile = New List(Of String())()
+        Dim ListRecs = New List(Of String())()
+        Dim ListRecs_file = New List(Of String())()
         Dim records()() As String
 
         Try
 
-            RcsvLoad_Array(dummyRecords_resouces, p_MyResources)
-            csvLoad_Array(dummyRecords_csvfile, p_csvFileName)
+            RcsvLoad_Array(ListRecs, p_MyResources)
+            csvLoad_Array(ListRecs_file, p_csvFileName)
 
             ' Counts are taken before the header is removed. A file with a header and 10 data rows
             ' gives csvDataCount 11, and 10 rows are appended.
-            RcsvDataCount = dummyRecords_resouces.Count
-            csvDataCount = dummyRecords_csvfile.Count
+            RcsvDataCount = ListRecs.Count
+            csvDataCount = ListRecs_file.Count
 
             ' Drops the file's header row so only the resource's header remains in the result. If
             ' the file gave no rows, this throws, and the method shows Err_Re03 and returns
             ' Nothing.
-            dummyRecords_csvfile.RemoveAt(0)  '#First-Recordを除外する
-            dummyRecords_resouces.AddRange(dummyRecords_csvfile)
+            ListRecs_file.RemoveAt(0)  '#First-Recordを除外する
+            ListRecs.AddRange(ListRecs_file)
 
-            records = dummyRecords_resouces.ToArray
+            records = ListRecs.ToArray
 
             Return records
 
@@ -93,7 +93,7 @@ Public Class clsReadcsvfile
 
     End Function
 
-    Private Sub csvLoad_Array(ByRef p_dummyRecords As List(Of String()), ByVal p_csvFileName As String)
+    Private Sub csvLoad_Array(ByRef p_ListRecs As List(Of String()), ByVal p_csvFileName As String)
 
         Try
 
@@ -114,7 +114,7 @@ Public Class clsReadcsvfile
                     If fields(0) = "" Then
                         Continue While
                     Else
-                        p_dummyRecords.Add(fields)
+                        p_ListRecs.Add(fields)
                         Continue While
                     End If
 
@@ -132,13 +132,12 @@ Public Class clsReadcsvfile
 
     End Sub
 
-    Private Sub RcsvLoad_Array(ByRef p_dummyRecords As List(Of String()), ByRef p_MyResources As Object)
+    Private Sub RcsvLoad_Array(ByRef p_ListRecs As List(Of String()), ByRef p_MyResources As Object)
 
         Try
 
             ' The resource is read as CSV text in memory, so no encoding is applied.
-            Dim csvRes As Object = p_MyResources
-            Dim sr As New StringReader(CStr(csvRes))
+            Dim sr As New StringReader(CStr(p_MyResources))
 
             Dim parser As New TextFieldParser(sr)
             parser.TextFieldType = FieldType.Delimited
@@ -150,7 +149,7 @@ Public Class clsReadcsvfile
 
             While (Not parser.EndOfData)
                 fields = parser.ReadFields
-                p_dummyRecords.Add(fields)
+                p_ListRecs.Add(fields)
             End While
 
             parser.Close()

@@ -148,19 +148,19 @@ Partial Public Class Form1
     'クリック等を行わない状態での移動処理
     Private Sub PictureBox1_MouseMove(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseMove
 
-        Dim flag_Flu As Boolean = True
+        Dim blNormalMode As Boolean = True
         Dim MousePoint As Point
 
         Try
             Call CursorsChange()
 
             If PTLN.tPointSetMode = True Or PTLN.tLinePPSetMode = True Or PTLN.tLineDiffSetMode = True Or PTLN.tLineHVSetMode = True Or PTLN.tLineFibonacciSetMode = True Then
-                flag_Flu = False
+                blNormalMode = False
             End If
 
             ' With no drawing mode active and the vertical cursor fixed, the whole move handler
             ' exits. The price and average readouts then stay frozen at the fixed position.
-            If flag_Flu = True Then
+            If blNormalMode = True Then
                 If PTLN.MouseDownVFixFlag = True Then  'マウスボタン押しこみモード
                     Exit Sub
                 End If
@@ -270,7 +270,7 @@ Partial Public Class Form1
 
                 ' The vertical-cursor follow runs only when no line mode is active, or when point
                 ' mode is active.
-                If flag_Flu = True Or PTLN.tPointSetMode = True Then
+                If blNormalMode = True Or PTLN.tPointSetMode = True Then
                     Call PTLN.PictureBox1_MouseMove_VFC(sender, e)
                 End If
 

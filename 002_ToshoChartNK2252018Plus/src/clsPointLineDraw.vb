@@ -154,19 +154,19 @@ Public Class clsPointLineDraw
         MouseDownVFixFlag = False
     End Sub
 
-    Public Sub grDisplay_VFC(ByVal g As Graphics, ByVal XposForValueDisp As Integer, ByVal YposForDateDisp As Integer, ByVal XposBiasForPanel1 As Integer, ByVal YposBiasForPane1 As Integer)
+    Public Sub grDisplay_VFC(ByVal g As Graphics, ByVal XposForValueDisp As Integer, ByVal YposForDateDisp As Integer, ByVal XposBiasForPanel1 As Integer, ByVal YposBiasForPanel1 As Integer)
         Try
-            Dim bRr As Boolean
-            ' bRr is true when no drawing tool is active.
+            Dim blNormalMode As Boolean
+            ' True when no drawing tool is active.
             If tPointSetMode = False And tLineSetMode = False And tLinePPSetMode = False And tLineDiffSetMode = False And tLineHVSetMode = False And tLineFibonacciSetMode = False Then
-                bRr = True
+                blNormalMode = True
             Else
-                bRr = False
+                blNormalMode = False
             End If
 
             ' The crosshair and its labels appear only in normal or point mode, and only while the
             ' checkbox is ticked.
-            If (bRr = True Or tPointSetMode = True) And Form1.CheckBox_CCursor.Checked = True Then
+            If (blNormalMode = True Or tPointSetMode = True) And Form1.CheckBox_CCursor.Checked = True Then
                 Form1.lbl_HV_Value.Visible = True
                 Form1.lbl_HV_Date.Visible = True
                 ' The fixed mark has arms of MarkDot px sideways and 20 px up and down.
@@ -179,11 +179,11 @@ Public Class clsPointLineDraw
                     g.DrawLine(penPVCross, 0, MouseMoveVFCPoint.Y, Form1.ipbw, MouseMoveVFCPoint.Y)
                     g.DrawLine(penPVCross, MouseMoveVFCPoint.X, 0, MouseMoveVFCPoint.X, Form1.ipbh)
                     'Value
-                    Form1.lbl_HV_Value.Location = New Point(XposForValueDisp + XposBiasForPanel1, (MouseMoveVFCPoint.Y + YposBiasForPane1) - Int(Form1.lbl_HV_Value.Size.Height / 2))
+                    Form1.lbl_HV_Value.Location = New Point(XposForValueDisp + XposBiasForPanel1, (MouseMoveVFCPoint.Y + YposBiasForPanel1) - Int(Form1.lbl_HV_Value.Size.Height / 2))
                     Form1.lbl_HV_Value.Text = MouseMoveStrValue
                     Form1.lbl_HV_Value.Refresh()
                     'Date
-                    Form1.lbl_HV_Date.Location = New Point((MouseMoveVFCPoint.X + XposBiasForPanel1) - Int(Form1.lbl_HV_Date.Size.Width / 2), YposForDateDisp + YposBiasForPane1)
+                    Form1.lbl_HV_Date.Location = New Point((MouseMoveVFCPoint.X + XposBiasForPanel1) - Int(Form1.lbl_HV_Date.Size.Width / 2), YposForDateDisp + YposBiasForPanel1)
                     Form1.lbl_HV_Date.Text = MouseMoveStrDate
                     Form1.lbl_HV_Date.Refresh()
                 End If

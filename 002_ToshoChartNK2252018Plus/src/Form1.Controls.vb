@@ -56,6 +56,39 @@ Partial Class Form1
     Friend WithEvents btn_PointSetMode As System.Windows.Forms.Button
     Friend WithEvents btn_PointHigh As System.Windows.Forms.Button
 
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents btn_PointOpen As System.Windows.Forms.Button
+    Friend WithEvents btn_Delete As System.Windows.Forms.Button
+    Friend WithEvents btn_PointClose As System.Windows.Forms.Button
+    Friend WithEvents btn_PointLow As System.Windows.Forms.Button
+    Friend WithEvents btn_LineFibonacci5Set As System.Windows.Forms.Button
+    Friend WithEvents btn_LineHVSet As System.Windows.Forms.Button
+    Friend WithEvents btn_LineDiffSet As System.Windows.Forms.Button
+    Friend WithEvents btn_LinePPSet As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents btn_PointConfirm As System.Windows.Forms.Button
+    Friend WithEvents btn_LineFibonacci3Set As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_DekidakaDisp As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioBtn_YosenRed As System.Windows.Forms.RadioButton
+    Friend WithEvents GrpBx_YosenColor As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioBtn_YosenBlue As System.Windows.Forms.RadioButton
+    Friend WithEvents Pane_for_Memo As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 表示中の値をコピーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 表示中の平均値をコピーToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents メモ画像貼付ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents メモ閉じるToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 表示中の差をコピー貼り付けToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 表示中のFiboをコピー貼り付けToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 表示閉じるToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents メモ帳移動ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btn_AverageColorSet As System.Windows.Forms.Button
+    Friend WithEvents lbl_HV_Value As System.Windows.Forms.Label
+    Friend WithEvents lbl_HV_Date As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_CCursor As System.Windows.Forms.CheckBox
+    Friend WithEvents メモ帳を閉じるToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
 #End Region
 
 End Class
